@@ -1,0 +1,11 @@
+Public Class CantEditDialog
+
+    ''' <summary>
+    ''' The designer gives OK_Button no DialogResult, so it is set here.
+    ''' </summary>
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+End Class
