@@ -63,4 +63,30 @@ Public Module Program
         [When](Function() Application.OpenForms.OfType(Of T).Any(Function(d) d.Visible),
                Sub() action(Application.OpenForms.OfType(Of T).First(Function(d) d.Visible)))
     End Sub
+
+    ''' <summary>bat の標準の拡張子設定(一件)</summary>
+    Public Const Bat As String = "bat||アプリ終了||||%file_path%||Commandをそのまま実行||_標準||@@"
+
+    ''' <summary>ExecS.config の中身: 拡張子設定(レコードごとに "@@" 区切り)、実行リスト、グループ、ウィンドウ状態</summary>
+    Public Function Config(ByVal extSet As String, Optional ByVal list As String = "", Optional ByVal group As String = "_標準", Optional ByVal winCond As String = "通常") As String
+        Dim e = Function(v As String) Security.SecurityElement.Escape(v)
+        Return "<?xml version=""1.0""?><USettings><ExtSet>" & e(extSet) & "</ExtSet><Group>" & e(group) & "</Group><List>" & e(list) & "</List><WinCond>" & winCond & "</WinCond></USettings>"
+    End Function
+
+    ''' <summary>コントロールの保護された OnXxx を呼んでイベントを起こす(Handles で結ばれたハンドラが動く)。</summary>
+    Public Sub Fire(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>一覧の行の六つの列を "|" でつないだもの</summary>
+    Public Function Row(ByVal list As ListView, ByVal i As Integer) As String
+        Return String.Join("|", Enumerable.Range(0, 6).Select(Function(j) list.Items(i).SubItems(j).Text))
+    End Function
+
+    ''' <summary>空の一時フォルダ</summary>
+    Public Function TempDir() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "execs-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
 End Module

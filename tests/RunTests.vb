@@ -1,0 +1,95 @@
+Imports System.IO
+
+''' <summary>ジョブ 4 から 6: 実行、中止、行メニューからの強制終了</summary>
+Public Class RunTests
+    Private ReadOnly Dir As String = TempDir()
+
+    Private Function Sh(ByVal script As String, Optional ByVal cond As String = "アプリ終了") As String
+        Return "実行待ち||" & cond & "||-c """ & script & """||" & Dir & "||/bin/sh||AppPath+Commandで実行||"
+    End Function
+
+    Private Shared Function Statuses(ByVal f As ExecS.frmMain) As String()
+        Return f.lvFileList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub RunEndsEachRowByItsModeAndExitCode()
+        Dim script = Path.Combine(Dir, "job.sh")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "touch direct" & vbLf)
+        Process.Start("chmod", "+x " & script).WaitForExit()
+        Dim f = Program.Start(Config(""))
+        Ui(Sub()
+               f.AddList(Sh("exit 0"))
+               f.AddList(Sh("exit 3"))
+               f.AddList("実行待ち||アプリ終了||echo ok > cmd.txt||" & Dir & "/x||||CommandをCMD.EXEに渡す||")
+               f.AddList("実行待ち||アプリ終了||" & script & "||" & script & "||||Commandをそのまま実行||")
+               f.AddList("実行待ち||アプリ終了||x||" & Dir & "/missing||||Commandをそのまま実行||")
+               File.WriteAllText(Dir & "/x", "")
+               f.btnExec.PerformClick()
+               Assert.Equal({"完了", "完了(異常終了)-アプリが異常終了コード出力", "完了", "完了", "完了(OPEN異常)"}, Statuses(f))
+               Assert.Equal({Color.PaleGreen, Color.LightPink, Color.PaleGreen, Color.PaleGreen, Color.LightPink}, f.lvFileList.Items.Cast(Of ListViewItem).Select(Function(i) i.BackColor))
+               Assert.Equal("ok", File.ReadAllText(Path.Combine(Dir, "cmd.txt")).Trim())
+               Assert.True(File.Exists(Path.Combine(Dir, "direct")))
+               Assert.Equal("ExecS 0.2.3.03", f.Text)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ForcedCpuIdleAndProcessIdRowsEnd()
+        Dim sleeper = Process.Start("sleep", "2")
+        Dim f = Program.Start(Config(""))
+        Ui(Sub()
+               f.WaitTime = 1
+               f.AddList("実行待ち||アプリ終了||" & sleeper.Id & "||||||プロセスIDとして処理する||")
+               f.AddList("実行待ち||強制終了||30||" & Dir & "||/bin/sleep||AppPath+Commandで実行||")
+               f.AddList("実行待ち||CPU低負荷||30||" & Dir & "||/bin/sleep||AppPath+Commandで実行||")
+               f.AddList("実行待ち||アプリ終了||abc||||||プロセスIDとして処理する||")
+               f.btnExec.PerformClick()
+               Assert.Equal({"完了(正常終了の保証なし)", "完了", "完了", "完了(OPEN異常)-Commandが数値ではない"}, Statuses(f))
+               Assert.EndsWith("/sleep", f.lvFileList.Items(0).SubItems(4).Text)
+               Assert.True(f.ReturnValueP.HasExited)
+           End Sub)
+    End Sub
+    <Fact>
+    Public Sub RowDroppedDuringTheRunIsRunToo()
+        Dim f = Program.Start(Config("/folder||アプリ終了||/bin/sh||-c ""sleep 1""||AppPath+Commandで実行||_標準||@@"))
+        Dim drop = Sub() Fire(f.lvFileList, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {Dir}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Ui(Sub()
+               drop()
+               [When](Function() f.lvFileList.Items(0).BackColor = Color.Yellow, drop)
+               f.btnExec.PerformClick()
+               Assert.Equal({"完了", "完了"}, Statuses(f))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelMarksTheRunningRowAndStopsTheRun()
+        Dim f = Program.Start(Config(""))
+        Ui(Sub()
+               f.AddList(Sh("exec sleep 30"))
+               f.AddList(Sh("exit 0"))
+               [When](Function() f.lvFileList.Items(0).Text = "終了待ち", Sub() f.btnCancel.PerformClick())
+               f.btnExec.PerformClick()
+               Assert.Equal({"中止", "実行待ち"}, Statuses(f))
+               Assert.Equal(Color.LightPink, f.lvFileList.Items(0).BackColor)
+               Assert.True(f.ReturnValueP.WaitForExit(5000))
+               Assert.True(f.btnExec.Enabled)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KillFromTheRowMenuEndsTheRunningRow()
+        Dim f = Program.Start(Config(Bat, Sh("exec sleep 30") & "@@"))
+        Ui(Sub()
+               [When](Function() f.lvFileList.Items(0).Text = "終了待ち",
+                      Sub()
+                          f.lvFileList.Items(0).Selected = True
+                          Fire(f.cmnuKanryou, "OnOpening", New ComponentModel.CancelEventArgs())
+                          f.cmnuKill.PerformClick()
+                      End Sub)
+               f.btnExec.PerformClick()
+               Assert.Equal({"完了(異常終了)-アプリが異常終了コード出力"}, Statuses(f))
+               Assert.True(f.ReturnValueP.HasExited)
+           End Sub)
+    End Sub
+End Class
