@@ -1442,7 +1442,7 @@ Public Class frmMain
         Next
         ' If the saved group no longer exists, IndexOf gives -1 and both combo boxes end up with
         ' no selection.
-        Setting.cbGroup.SelectedIndex = Me.GroupList.IndexOf(USettings.Instance.Group)
+        Setting.cbGroup.SelectedIndex = Setting.cbGroup.Items.IndexOf(USettings.Instance.Group)
         Me.cbMainGroup.SelectedIndex = Me.GroupList.IndexOf(USettings.Instance.Group)
         AddSetting()
         If Me.lvFileList.Items.Count = 0 Then
