@@ -1580,7 +1580,7 @@ Public Class frmMain
 #End Region
 
 #Region "cbMainGroup"
-    Private Sub cbMainGroup_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbMainGroup.TextChanged
+    Private Sub cbMainGroup_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbMainGroup.TextChanged, cbMainGroup.SelectedIndexChanged
         Me.GroupIndex = Me.cbMainGroup.SelectedIndex
         Console.WriteLine(GroupIndex)
     End Sub

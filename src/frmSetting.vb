@@ -91,7 +91,7 @@ Public Class frmSetting
         frmMain.LoadExtSetting()
     End Sub
 
-    Private Sub cbGroup_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbGroup.TextChanged
+    Private Sub cbGroup_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbGroup.TextChanged, cbGroup.SelectedIndexChanged
         Me.lvExtSetting.Items.Clear()
         frmMain.AddSetting()
     End Sub

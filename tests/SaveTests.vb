@@ -27,9 +27,9 @@ Public Class SaveTests
 
     <Fact>
     Public Sub CloseSavesSettingsQueueAndGroup()
-        Dim f = Program.Start(Config(Records, Rows, "A", "最小化"))
+        Dim f = Program.Start(Config(Records, Rows, "B", "最小化"))
         Ui(Sub()
-               f.cbMainGroup.Text = "B"
+               f.cbMainGroup.Text = "A"
                f.Close()
            End Sub)
         f = Program.Start(IO.File.ReadAllText(ConfigPath))
@@ -38,8 +38,8 @@ Public Class SaveTests
                Assert.Equal("実行待ち|CPU低負荷|b|/tmp/b|/bin/b|AppPath+Commandで実行", Row(f.lvFileList, 1))
                Assert.Equal({Color.PaleGreen, f.lvFileList.BackColor, Color.LightPink, Color.LightPink}, f.lvFileList.Items.Cast(Of ListViewItem).Select(Function(i) i.BackColor))
                Assert.Equal({"bat", "zip"}, f.Setting.lvAllSetting.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))
-               Assert.Equal("B", f.cbMainGroup.Text)
-               Assert.Equal("B", f.Setting.cbGroup.Text)
+               Assert.Equal("A", f.cbMainGroup.Text)
+               Assert.Equal("A", f.Setting.cbGroup.Text)
                Assert.True(f.cmnuWinMinimize.Checked)
            End Sub)
     End Sub
