@@ -36,9 +36,9 @@ Public Class RunTests
 
     <Fact>
     Public Sub ForcedCpuIdleAndProcessIdRowsEnd()
-        Dim sleeper = Process.Start("sleep", "2")
         Dim f = Program.Start(Config(""))
         Ui(Sub()
+               Dim sleeper = Process.Start("sleep", "3")
                f.WaitTime = 1
                f.AddList("実行待ち||アプリ終了||" & sleeper.Id & "||||||プロセスIDとして処理する||")
                f.AddList("実行待ち||強制終了||30||" & Dir & "||/bin/sleep||AppPath+Commandで実行||")
