@@ -32,7 +32,7 @@ Public Class DropTests
     Public Sub DroppedFilesGetTheRecordOfTheMainGroup()
         Dim f = Program.Start(Config(Records, group:="A"))
         Ui(Sub()
-               Fire(f.lvFileList, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, Paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+               Drop(f, Paths)
                Assert.Equal(Expected(), Enumerable.Range(0, 4).Select(Function(i) Row(f.lvFileList, i)))
            End Sub)
     End Sub
@@ -53,7 +53,7 @@ Public Class DropTests
     Public Sub WithoutDefaultRecordThePathItselfRunsOnCpuIdle()
         Dim f = Program.Start(Config(Records, group:="B"))
         Ui(Sub()
-               Fire(f.lvFileList, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {Paths(3), Paths(0)}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+               Drop(f, {Paths(3), Paths(0)})
                Assert.Equal("実行待ち|CPU低負荷|" & Paths(3) & "|" & Paths(3) & "||Commandをそのまま実行", Row(f.lvFileList, 0))
                Assert.Equal("実行待ち|CPU低負荷|other|" & Paths(0) & "||Commandをそのまま実行", Row(f.lvFileList, 1))
            End Sub)

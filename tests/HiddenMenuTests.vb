@@ -4,10 +4,6 @@ Imports System.IO
 Public Class HiddenMenuTests
     Private ReadOnly Dir As String = TempDir()
 
-    Private Function Queued(ByVal cond As String, ByVal script As String) As String
-        Return "実行待ち||" & cond & "||-c """ & script & """||" & Dir & "||/bin/sh||AppPath+Commandで実行||@@"
-    End Function
-
     <Fact>
     Public Sub WaitTimeDialogSetsWaitTimeAndMenuText()
         Dim f = Program.Start(Config(Bat))
@@ -31,7 +27,7 @@ Public Class HiddenMenuTests
 
     <Fact>
     Public Sub PriorityHighRaisesTheRunningJob()
-        Dim f = Program.Start(Config(Bat, Queued("CPU低負荷", "exec sleep 30")))
+        Dim f = Program.Start(Config(Bat, ShRow(Dir, "exec sleep 30", "CPU低負荷") & "@@"))
         Dim priority As ProcessPriorityClass
         Ui(Sub()
                f.WaitTime = 2
@@ -51,7 +47,7 @@ Public Class HiddenMenuTests
         File.WriteAllText(Path.Combine(data, "Trash/files/old/a.txt"), "")
         File.WriteAllText(Path.Combine(data, "Trash/info/old.trashinfo"), "")
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", data)
-        Dim f = Program.Start(Config(Bat, Queued("アプリ終了", "exit 1") & Queued("アプリ終了", "exit 0")))
+        Dim f = Program.Start(Config(Bat, ShRow(Dir, "exit 1") & "@@" & ShRow(Dir, "exit 0") & "@@"))
         Ui(Sub()
                f.cmnuiTrash.PerformClick()
                f.btnExec.PerformClick()

@@ -83,6 +83,16 @@ Public Module Program
         Return String.Join("|", Enumerable.Range(0, 6).Select(Function(j) list.Items(i).SubItems(j).Text))
     End Function
 
+    ''' <summary>ファイルやフォルダを一覧にドロップする(lvFileList の DragDrop)</summary>
+    Public Sub Drop(ByVal f As ExecS.frmMain, ByVal paths As String())
+        Fire(f.lvFileList, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+    End Sub
+
+    ''' <summary>/bin/sh -c script を AppPath+Commandで実行する実行待ちの行(AddList の形式)</summary>
+    Public Function ShRow(ByVal dir As String, ByVal script As String, Optional ByVal cond As String = "アプリ終了") As String
+        Return "実行待ち||" & cond & "||-c """ & script & """||" & dir & "||/bin/sh||AppPath+Commandで実行||"
+    End Function
+
     ''' <summary>空の一時フォルダ</summary>
     Public Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "execs-" & Guid.NewGuid().ToString("N"))

@@ -4,10 +4,6 @@ Imports System.IO
 Public Class RunTests
     Private ReadOnly Dir As String = TempDir()
 
-    Private Function Sh(ByVal script As String, Optional ByVal cond As String = "アプリ終了") As String
-        Return "実行待ち||" & cond & "||-c """ & script & """||" & Dir & "||/bin/sh||AppPath+Commandで実行||"
-    End Function
-
     Private Shared Function Statuses(ByVal f As ExecS.frmMain) As String()
         Return f.lvFileList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
     End Function
@@ -19,8 +15,8 @@ Public Class RunTests
         Process.Start("chmod", "+x " & script).WaitForExit()
         Dim f = Program.Start(Config(""))
         Ui(Sub()
-               f.AddList(Sh("exit 0"))
-               f.AddList(Sh("exit 3"))
+               f.AddList(ShRow(Dir, "exit 0"))
+               f.AddList(ShRow(Dir, "exit 3"))
                f.AddList("実行待ち||アプリ終了||echo ok > cmd.txt||" & Dir & "/x||||CommandをCMD.EXEに渡す||")
                f.AddList("実行待ち||アプリ終了||" & script & "||" & script & "||||Commandをそのまま実行||")
                f.AddList("実行待ち||アプリ終了||x||" & Dir & "/missing||||Commandをそのまま実行||")
@@ -53,10 +49,10 @@ Public Class RunTests
     <Fact>
     Public Sub RowDroppedDuringTheRunIsRunToo()
         Dim f = Program.Start(Config("/folder||アプリ終了||/bin/sh||-c ""sleep 1""||AppPath+Commandで実行||_標準||@@"))
-        Dim drop = Sub() Fire(f.lvFileList, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {Dir}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Dim dropDir = Sub() Drop(f, {Dir})
         Ui(Sub()
-               drop()
-               [When](Function() f.lvFileList.Items(0).BackColor = Color.Yellow, drop)
+               dropDir()
+               [When](Function() f.lvFileList.Items(0).BackColor = Color.Yellow, dropDir)
                f.btnExec.PerformClick()
                Assert.Equal({"完了", "完了"}, Statuses(f))
            End Sub)
@@ -66,8 +62,8 @@ Public Class RunTests
     Public Sub CancelMarksTheRunningRowAndStopsTheRun()
         Dim f = Program.Start(Config(""))
         Ui(Sub()
-               f.AddList(Sh("exec sleep 30"))
-               f.AddList(Sh("exit 0"))
+               f.AddList(ShRow(Dir, "exec sleep 30"))
+               f.AddList(ShRow(Dir, "exit 0"))
                [When](Function() f.lvFileList.Items(0).Text = "終了待ち", Sub() f.btnCancel.PerformClick())
                f.btnExec.PerformClick()
                Assert.Equal({"中止", "実行待ち"}, Statuses(f))
@@ -79,7 +75,7 @@ Public Class RunTests
 
     <Fact>
     Public Sub KillFromTheRowMenuEndsTheRunningRow()
-        Dim f = Program.Start(Config(Bat, Sh("exec sleep 30") & "@@"))
+        Dim f = Program.Start(Config(Bat, ShRow(Dir, "exec sleep 30") & "@@"))
         Ui(Sub()
                [When](Function() f.lvFileList.Items(0).Text = "終了待ち",
                       Sub()
