@@ -34,18 +34,20 @@ Public Class RunTests
     Public Sub ForcedCpuIdleAndProcessIdRowsEnd()
         Dim f = Program.Start(Config(""))
         Ui(Sub()
-               Dim sleeper = Process.Start("sleep", "3")
+               Dim sleeper = Process.Start("sleep", "30")
                f.WaitTime = 1
                f.AddList("実行待ち||アプリ終了||" & sleeper.Id & "||||||プロセスIDとして処理する||")
                f.AddList("実行待ち||強制終了||30||" & Dir & "||/bin/sleep||AppPath+Commandで実行||")
                f.AddList("実行待ち||CPU低負荷||30||" & Dir & "||/bin/sleep||AppPath+Commandで実行||")
                f.AddList("実行待ち||アプリ終了||abc||||||プロセスIDとして処理する||")
+               [When](Function() f.lvFileList.Items(0).Text = "終了待ち", Sub() sleeper.Kill())
                f.btnExec.PerformClick()
                Assert.Equal({"完了(正常終了の保証なし)", "完了", "完了", "完了(OPEN異常)-Commandが数値ではない"}, Statuses(f))
                Assert.EndsWith("/sleep", f.lvFileList.Items(0).SubItems(4).Text)
                Assert.True(f.ReturnValueP.HasExited)
            End Sub)
     End Sub
+
     <Fact>
     Public Sub RowDroppedDuringTheRunIsRunToo()
         Dim f = Program.Start(Config("/folder||アプリ終了||/bin/sh||-c ""sleep 1""||AppPath+Commandで実行||_標準||@@"))
