@@ -792,11 +792,12 @@ Public Class frmMain
 
 #Region "デリゲート"
     ''' <summary>
-    ''' Ignored while cancel is set, so a worker finishing late cannot overwrite the "中止" written by
-    ''' Execute. The row changed is the one at Executing_number when the call is handled.
+    ''' Ignored while cancel is set or once the run has ended (Executing_number -1), so a worker
+    ''' finishing late cannot overwrite the "中止" written by Execute. The row changed is the one at
+    ''' Executing_number when the call is handled.
     ''' </summary>
     Private Sub SetCondition(ByVal condition As String) '実行状態変更
-        If Me.CancelFlag Then
+        If Me.CancelFlag Or Me.Executing_number = -1 Then
 
         Else
             Me.lvFileList.Items(Me.Executing_number).Text = condition

@@ -73,6 +73,11 @@ Public Class RunTests
                Assert.True(f.ReturnValueP.WaitForExit(5000))
                Assert.True(f.btnExec.Enabled)
            End Sub)
+        ' 止められた行のワーカーは 100 ms ごとに終了を見て、実行が終わった後で状態を送る。それは捨てられる。
+        Threading.Thread.Sleep(1000)
+        ' テストホストはワーカーから漏れた例外を握りつぶすので、遅れた状態をワーカーと同じく Invoke で送り、例外が出ないことを見る。
+        f.Invoke([Delegate].CreateDelegate(GetType(ExecS.frmMain.SetConditionDelegate), f, "SetCondition"), "完了")
+        Ui(Sub() Assert.Equal({"中止", "実行待ち"}, Statuses(f)))
     End Sub
 
     <Fact>
