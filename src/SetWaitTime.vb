@@ -7,10 +7,12 @@ Public Class SetWaitTime
 		Handles OK_Button.Click
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        ' Only a value of at least 1 after ToRoundDown to 0 digits is stored. Anything smaller
-        ' leaves WaitTime unchanged, yet the dialog still returns OK.
-        If frmMain.ToRoundDown(Double.Parse(Me.txtWaitTime.Text), 0) >= 1 Then
-            frmMain.WaitTime = CInt(frmMain.ToRoundDown(Double.Parse(Me.txtWaitTime.Text), 0))
+        ' Only a number of at least 1 after ToRoundDown to 0 digits is stored. Anything smaller,
+        ' an empty box or text that is not a number leaves WaitTime unchanged, yet the dialog
+        ' still returns OK.
+        Dim seconds As Double
+        If Double.TryParse(Me.txtWaitTime.Text, seconds) AndAlso frmMain.ToRoundDown(seconds, 0) >= 1 Then
+            frmMain.WaitTime = CInt(frmMain.ToRoundDown(seconds, 0))
         End If
         Me.Close()
 	End Sub

@@ -85,8 +85,12 @@ Public Class USettings
         Dim fs As New FileStream(path, FileMode.Open, FileAccess.Read)
         Dim xs As New XmlSerializer(GetType(USettings))
         'デシリアライズする
-        Dim settings As Object = xs.Deserialize(fs)
-        fs.Close()
+        Dim settings As Object
+        Try
+            settings = xs.Deserialize(fs)
+        Finally
+            fs.Close()
+        End Try
 
         ' The current settings are replaced only after deserialization succeeds.
         USettings.Instance = CType(settings, USettings)
@@ -117,8 +121,12 @@ Public Class USettings
         ' Only USettings may be deserialized from the file; see SettingsBinder.
         bf.Binder = New SettingsBinder()
         'デシリアライズする
-        Dim settings As Object = bf.Deserialize(fs)
-        fs.Close()
+        Dim settings As Object
+        Try
+            settings = bf.Deserialize(fs)
+        Finally
+            fs.Close()
+        End Try
 
         USettings.Instance = CType(settings, USettings)
     End Sub
@@ -146,13 +154,17 @@ Public Class USettings
         Dim regkey As RegistryKey = _
             USettings.GetSettingRegistry()
         ' Settings are held as the key's default, unnamed value. If nothing was saved yet,
-        ' GetValue returns Nothing and the MemoryStream constructor throws.
-        Dim bin As Byte() = CType(regkey.GetValue(""), Byte())
-        Dim ms As New MemoryStream(bin, False)
-        'デシリアライズする
-        USettings.Instance = CType(bf.Deserialize(ms), USettings)
-        ms.Close()
-        regkey.Close()
+        ' GetValue returns Nothing and the MemoryStream constructor throws. The key is closed
+        ' either way.
+        Try
+            Dim bin As Byte() = CType(regkey.GetValue(""), Byte())
+            Dim ms As New MemoryStream(bin, False)
+            'デシリアライズする
+            USettings.Instance = CType(bf.Deserialize(ms), USettings)
+            ms.Close()
+        Finally
+            regkey.Close()
+        End Try
     End Sub
 
     ''' <summary>

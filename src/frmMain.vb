@@ -109,7 +109,7 @@ Public Class frmMain
         Dim CpuTime1 As Double = 0
         Dim SumCpuTimeDiff As Double = 0
 
-        Dim p As Process = New Process
+        Dim p As Process = Nothing
         Dim pcCategory As New PerformanceCounterCategory("Process")
         Dim pids As New List(Of Integer)
         Dim CpuTimes As New List(Of Double)
@@ -191,8 +191,8 @@ Public Class frmMain
                     End If
             End Select
 
-            ' An unrecognised mode leaves p as a Process that was never started, so its first use
-            ' below throws InvalidOperationException and the row is marked failed.
+            ' An unrecognised mode leaves p as Nothing, so its first use below throws and the
+            ' general Catch marks the row failed.
             Me.Invoke(WP, "開始")
 
             If Hogewhite <> "プロセスIDとして処理する" Then
@@ -253,6 +253,8 @@ Public Class frmMain
                                 End If
 
                             End If
+                            PID_c.Dispose()
+                            Creator.Dispose()
                         Next
 
 
@@ -291,7 +293,7 @@ Public Class frmMain
             Else
                 Me.Invoke(WP, "完了(異常終了)-" & Err.Number.ToString & "-" & Err.Erl.ToString & "-" & Err.Description)
             End If
-            If Not (p.HasExited) Then
+            If p IsNot Nothing AndAlso Not (p.HasExited) Then
                 p.Kill()
             End If
         Catch e2 As ArgumentOutOfRangeException
@@ -323,6 +325,8 @@ Public Class frmMain
             End If
         Catch ex As Exception
             Return -1
+        Finally
+            Creator.Dispose()
         End Try
     End Function
 #End Region
@@ -345,6 +349,8 @@ Public Class frmMain
             End If
         Catch ex As Exception
             Return -1
+        Finally
+            PID_c.Dispose()
         End Try
     End Function
 #End Region
@@ -370,7 +376,7 @@ Public Class frmMain
         Dim GCO As New GetConditionDelegate(AddressOf GetCondition)
         Dim AA As New GetAppPathDelegate(AddressOf GetAppPath)
         Dim apppath As String = ""
-        Dim p As Process = New Process
+        Dim p As Process = Nothing
         Dim data As ExecPath = CType(state, ExecPath)
         Dim Hogewhite As String
         Dim PSI As New ProcessStartInfo
@@ -471,7 +477,7 @@ Public Class frmMain
             Else
                 Me.Invoke(WP, "完了(異常終了)-" & Err.Number.ToString & "-" & Err.Erl.ToString & "-" & Err.Description)
             End If
-            If Not (p.HasExited) Then
+            If p IsNot Nothing AndAlso Not (p.HasExited) Then
                 p.Kill()
             End If
         Catch e2 As ArgumentOutOfRangeException
@@ -503,7 +509,7 @@ Public Class frmMain
         Dim GCO As New GetConditionDelegate(AddressOf GetCondition)
         Dim AA As New GetAppPathDelegate(AddressOf GetAppPath)
         Dim apppath As String = ""
-        Dim p As Process = New Process
+        Dim p As Process = Nothing
         Dim data As ExecPath = CType(state, ExecPath)
         Dim Hogewhite As String
         Dim PSI As New ProcessStartInfo
@@ -600,7 +606,7 @@ Public Class frmMain
             Else
                 Me.Invoke(WP, "完了(異常終了)-" & Err.Number.ToString & "-" & Err.Erl.ToString & "-" & Err.Description)
             End If
-            If Not (p.HasExited) Then
+            If p IsNot Nothing AndAlso Not (p.HasExited) Then
                 p.Kill()
             End If
         Catch e2 As ArgumentOutOfRangeException
@@ -710,9 +716,10 @@ Public Class frmMain
                             lvFileList.Items(i).Text = "中止"
                             lvFileList.Items(i).BackColor = Color.LightPink
                             ' ReturnValueP holds the process most recently handed over by a
-                            ' worker. Exit For skips the remaining rows, and the outer loop then
-                            ' ends because CompleteCheck stops scanning at the "中止" row.
-                            If Me.ReturnValueP.HasExited Then
+                            ' worker, and is Nothing until the first one is. Exit For skips the
+                            ' remaining rows, and the outer loop then ends because CompleteCheck
+                            ' stops scanning at the "中止" row.
+                            If Me.ReturnValueP Is Nothing OrElse Me.ReturnValueP.HasExited Then
                                 Exit For
                             Else
                                 Me.ReturnValueP.Kill()
@@ -957,6 +964,9 @@ Public Class frmMain
 
 
                 Next
+                ' An empty table, as when no group is selected, has no row for the loop above to
+                ' reach, so the row gets the columns used when there is no "/default" row.
+                If Setting.lvExtSetting.Items.Count = 0 Then Me.lvFileList.Items(Me.lvFileList.Items.Count - 1).SubItems.AddRange(New String() {"CPU低負荷", DropItems(i), DropItems(i), "", "Commandをそのまま実行"})
 
             End If
         Next
@@ -1500,8 +1510,9 @@ Public Class frmMain
         Next
 
 
-        ' GroupIndex follows cbMainGroup's selection and must be a valid index when saving.
-        USettings.Instance.Group = Me.cbMainGroup.Items(Me.GroupIndex)
+        ' GroupIndex follows cbMainGroup's selection. With no group selected, as when the saved group
+        ' no longer exists or its records were deleted, the group last read or saved is kept.
+        If Me.cbMainGroup.SelectedIndex <> -1 Then USettings.Instance.Group = Me.cbMainGroup.Items(Me.GroupIndex)
 
         If cmnuWinNormal.Checked Then
             USettings.Instance.WinCond = "通常"
@@ -1629,7 +1640,7 @@ Public Class frmMain
 
 #Region "kudan"
     Private Sub cmnuKill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuKill.Click
-        Me.ReturnValueP.Kill()
+        If Me.ReturnValueP IsNot Nothing AndAlso Not Me.ReturnValueP.HasExited Then Me.ReturnValueP.Kill()
     End Sub
 #End Region
 
@@ -1751,6 +1762,9 @@ Public Class frmMain
                             End If
                         End If
                     Next
+                    ' An empty table, as when no group is selected, has no row for the loop above to
+                    ' reach, so the row gets the columns used when there is no "/default" row.
+                    If Setting.lvExtSetting.Items.Count = 0 Then Me.lvFileList.Items(Me.lvFileList.Items.Count - 1).SubItems.AddRange(New String() {"CPU低負荷", data(j), data(j), "", "Commandをそのまま実行"})
                 Next
 
                 cmnuExecCondition.Enabled = True

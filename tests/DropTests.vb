@@ -57,5 +57,11 @@ Public Class DropTests
                Assert.Equal("実行待ち|CPU低負荷|" & Paths(3) & "|" & Paths(3) & "||Commandをそのまま実行", Row(f.lvFileList, 0))
                Assert.Equal("実行待ち|CPU低負荷|other|" & Paths(0) & "||Commandをそのまま実行", Row(f.lvFileList, 1))
            End Sub)
+        ' 保存されたグループが無いとメインのグループは選ばれず、拡張子設定は空になる。それでもパスそのものが実行される。
+        f = Program.Start(Config(Records, group:="X"))
+        Ui(Sub()
+               Drop(f, {Paths(3)})
+               Assert.Equal("実行待ち|CPU低負荷|" & Paths(3) & "|" & Paths(3) & "||Commandをそのまま実行", Row(f.lvFileList, 0))
+           End Sub)
     End Sub
 End Class

@@ -22,6 +22,8 @@ Public Class HiddenMenuTests
                setWait("0.9")
                Assert.Equal(3, f.WaitTime)
                Assert.Equal("待ち時間=3秒", f.cmnuiWait.Text)
+               setWait("")
+               Assert.Equal(3, f.WaitTime)
            End Sub)
     End Sub
 

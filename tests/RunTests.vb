@@ -64,6 +64,12 @@ Public Class RunTests
     Public Sub CancelMarksTheRunningRowAndStopsTheRun()
         Dim f = Program.Start(Config(""))
         Ui(Sub()
+               ' 完了条件が三つのどれでもない行にはワーカーが無く、プロセスが一つも渡されないまま中止される。
+               f.AddList("実行待ち||条件なし||x||" & Dir & "||||Commandをそのまま実行||")
+               [When](Function() f.lvFileList.Items(0).BackColor = Color.Yellow, Sub() f.btnCancel.PerformClick())
+               f.btnExec.PerformClick()
+               Assert.Equal({"中止"}, Statuses(f))
+               f.btnClr.PerformClick()
                f.AddList(ShRow(Dir, "exec sleep 30"))
                f.AddList(ShRow(Dir, "exit 0"))
                [When](Function() f.lvFileList.Items(0).Text = "終了待ち", Sub() f.btnCancel.PerformClick())
@@ -78,6 +84,21 @@ Public Class RunTests
         ' テストホストはワーカーから漏れた例外を握りつぶすので、遅れた状態をワーカーと同じく Invoke で送り、例外が出ないことを見る。
         f.Invoke([Delegate].CreateDelegate(GetType(ExecS.frmMain.SetConditionDelegate), f, "SetCondition"), "完了")
         Ui(Sub() Assert.Equal({"中止", "実行待ち"}, Statuses(f)))
+    End Sub
+
+    <Fact>
+    Public Sub WorkerWhoseProcessCannotStartMarksTheRowFailed()
+        Dim f = Program.Start(Config(""))
+        Ui(Sub()
+               f.AddList("実行待ち||アプリ終了||||" & Dir & "||||Commandをそのまま実行||")
+               f.Executing_number = 0
+           End Sub)
+        ' ワーカーはスレッドプールで動き、そこから漏れた例外はプログラムを終わらせる。ここではテストのスレッドで直に呼ぶ。
+        For Each worker In {"Wait_CPU_Low", "Wait_App_Complete", "Forced_Termination_App"}
+            Ui(Sub() f.lvFileList.Items(0).Text = "実行待ち")
+            GetType(ExecS.frmMain).GetMethod(worker, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New ExecS.frmMain.ExecPath("")})
+            Ui(Sub() Assert.StartsWith("完了(異常終了)", f.lvFileList.Items(0).Text))
+        Next
     End Sub
 
     <Fact>

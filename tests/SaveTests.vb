@@ -42,5 +42,15 @@ Public Class SaveTests
                Assert.Equal("A", f.Setting.cbGroup.Text)
                Assert.True(f.cmnuWinMinimize.Checked)
            End Sub)
+        ' メインのグループの設定を設定ウィンドウで全部消すと、メインのグループは選ばれていない。それでも閉じるときに保存される。
+        f = Program.Start(Config(Records, Rows, "A"))
+        Ui(Sub()
+               f.Setting.lvExtSetting.Items(0).Selected = True
+               f.Setting.mnuiDelete.PerformClick()
+               f.Close()
+           End Sub)
+        Dim saved = IO.File.ReadAllText(ConfigPath)
+        Assert.DoesNotContain("zip||", saved)
+        Assert.Contains("完了(異常終了)||アプリ終了||d", saved)
     End Sub
 End Class
