@@ -110,20 +110,20 @@ Public Class frmFirstSetting
                 '選択ナンバーの記録
                 number = .lvExtSetting.SelectedItems(0).Index
                 '値をコピーしておこう
-                Dim _1 As String = .lvExtSetting.SelectedItems(0).SubItems(0).Text
-                Dim _2 As String = .lvExtSetting.SelectedItems(0).SubItems(1).Text
-                Dim _3 As String = .lvExtSetting.SelectedItems(0).SubItems(2).Text
-                Dim _4 As String = .lvExtSetting.SelectedItems(0).SubItems(3).Text
-                Dim _5 As String = .lvExtSetting.SelectedItems(0).SubItems(4).Text
-                Dim _6 As String = .lvExtSetting.SelectedItems(0).SubItems(5).Text
+                Dim Extention As String = .lvExtSetting.SelectedItems(0).SubItems(0).Text
+                Dim Complete As String = .lvExtSetting.SelectedItems(0).SubItems(1).Text
+                Dim AppPath As String = .lvExtSetting.SelectedItems(0).SubItems(2).Text
+                Dim Command As String = .lvExtSetting.SelectedItems(0).SubItems(3).Text
+                Dim CmdProcess As String = .lvExtSetting.SelectedItems(0).SubItems(4).Text
+                Dim Group As String = .lvExtSetting.SelectedItems(0).SubItems(5).Text
                 '入力してやるわ
-                txtExtention.Text = _1
+                txtExtention.Text = Extention
                 ' Column order matches the record's field order.
-                cbComplete.Text = _2
-                txtAppPath.Text = _3
-                txtCommand.Text = _4
-                cbCmdProcess.Text = _5
-                cbGroup.Text = _6
+                cbComplete.Text = Complete
+                txtAppPath.Text = AppPath
+                txtCommand.Text = Command
+                cbCmdProcess.Text = CmdProcess
+                cbGroup.Text = Group
             End If
         End With
     End Sub

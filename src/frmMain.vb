@@ -101,7 +101,7 @@ Public Class frmMain
         Dim GPR As New GetPriorityDelegate(AddressOf GetPriority)
         Dim GT_ As New GetTwentyDelegate(AddressOf GetTwenty)
         Dim data As ExecPath = CType(state, ExecPath)
-        Dim Hogewhite As String
+        Dim CommandProcess As String
         Dim PSI As New ProcessStartInfo
         Dim UsrWaitSecond As Integer = Me.WaitTime
 
@@ -115,9 +115,9 @@ Public Class frmMain
         Dim CpuTimes As New List(Of Double)
 
         Try
-            Hogewhite = CType(Me.Invoke(GT), String)
+            CommandProcess = CType(Me.Invoke(GT), String)
 
-            Select Case Hogewhite
+            Select Case CommandProcess
                 Case "Commandをそのまま実行" '1　コマンドをそのまま実行
                     PSI.FileName = data.StringValue
                     If cmnuWinNormal.Checked Then
@@ -195,7 +195,7 @@ Public Class frmMain
             ' general Catch marks the row failed.
             Me.Invoke(WP, "開始")
 
-            If Hogewhite <> "プロセスIDとして処理する" Then
+            If CommandProcess <> "プロセスIDとして処理する" Then
                 ' WaitForInputIdle needs a process with a graphical interface. A process without
                 ' one, such as cmd.exe, makes it throw InvalidOperationException, which the first
                 ' Catch reports as a failure. A process attached by ID skips this wait.
@@ -378,13 +378,13 @@ Public Class frmMain
         Dim apppath As String = ""
         Dim p As Process = Nothing
         Dim data As ExecPath = CType(state, ExecPath)
-        Dim Hogewhite As String
+        Dim CommandProcess As String
         Dim PSI As New ProcessStartInfo
 
         Try
-            Hogewhite = CType(Me.Invoke(GT), String)
+            CommandProcess = CType(Me.Invoke(GT), String)
 
-            Select Case Hogewhite
+            Select Case CommandProcess
                 Case "Commandをそのまま実行" '1　コマンドをそのまま実行
                     PSI.FileName = data.StringValue
                     If cmnuWinNormal.Checked Then
@@ -455,7 +455,7 @@ Public Class frmMain
             Loop
             ' The exit code is only read for processes this worker started. A process attached by
             ' ID is reported with "完了(正常終了の保証なし)" instead.
-            If (Hogewhite <> "プロセスIDとして処理する") Then
+            If (CommandProcess <> "プロセスIDとして処理する") Then
                 If (p.ExitCode = 0) Then
                     Me.Invoke(WP, "完了")
                 Else
@@ -511,7 +511,7 @@ Public Class frmMain
         Dim apppath As String = ""
         Dim p As Process = Nothing
         Dim data As ExecPath = CType(state, ExecPath)
-        Dim Hogewhite As String
+        Dim CommandProcess As String
         Dim PSI As New ProcessStartInfo
 
 
@@ -522,9 +522,9 @@ Public Class frmMain
         Dim SumCpuTimeDiff As Double = 0
 
         Try
-            Hogewhite = CType(Me.Invoke(GT), String)
+            CommandProcess = CType(Me.Invoke(GT), String)
 
-            Select Case Hogewhite
+            Select Case CommandProcess
                 Case "Commandをそのまま実行" '1　コマンドをそのまま実行
                     PSI.FileName = data.StringValue
                     If cmnuWinNormal.Checked Then
@@ -880,7 +880,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lvFileList_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lvFileList.DragDrop
-        Dim FilePath As String
+        Dim Extention As String
         Dim Target As String() = New String(2) {}
         Dim index As Integer = -1
         Dim Command As String
@@ -904,14 +904,14 @@ Public Class frmMain
                 ' This is the key for the extension table: "/folder" for a directory, "/none"
                 ' without an extension, and otherwise the lower-case extension without the dot,
                 ' e.g. "Data.PAR2" gives "par2".
-                FilePath = System.IO.Path.GetExtension(DropItems(i)).ToLower() '拡張子を変数Pathに代入
+                Extention = System.IO.Path.GetExtension(DropItems(i)).ToLower() '拡張子を変数Extentionに代入
                 If System.IO.Directory.Exists(DropItems(i)) Then
-                    FilePath = "/folder"
-                ElseIf Len(FilePath) > 1 Then     '拡張子が""でなければ
-                    FilePath = FilePath.Substring(1, Len(FilePath) - 1) '最初の文字列の除去
+                    Extention = "/folder"
+                ElseIf Len(Extention) > 1 Then     '拡張子が""でなければ
+                    Extention = Extention.Substring(1, Len(Extention) - 1) '最初の文字列の除去
 
                 Else
-                    FilePath = "/none"
+                    Extention = "/none"
                 End If
 
 
@@ -923,7 +923,7 @@ Public Class frmMain
                     If Setting.lvExtSetting.Items(j).Text = "/default" Then
                         index = j
                     End If
-                    If (FilePath = Setting.lvExtSetting.Items(j).Text) Then
+                    If (Extention = Setting.lvExtSetting.Items(j).Text) Then
 
                         Me.lvFileList.Items(Me.lvFileList.Items.Count - 1).SubItems.Add(Setting.lvExtSetting.Items(j).SubItems(1).Text)
                         Target(0) = Setting.lvExtSetting.Items(j).SubItems(2).Text
@@ -1695,7 +1695,7 @@ Public Class frmMain
                 'クリップボードからファイル一覧取得
                 Dim oFileList As Collections.Specialized.StringCollection = Clipboard.GetFileDropList()
                 Dim data As String()
-                Dim FilePath As String
+                Dim Extention As String
                 Dim Target As String() = New String(2) {}
                 Dim index As Integer = -1
                 Dim Command As String
@@ -1716,13 +1716,13 @@ Public Class frmMain
                 ' out here.
                 For j As Integer = 0 To data.Length - 1
 
-                    FilePath = System.IO.Path.GetExtension(data(j)).ToLower() '拡張子を変数Pathに代入
+                    Extention = System.IO.Path.GetExtension(data(j)).ToLower() '拡張子を変数Extentionに代入
                     If System.IO.Directory.Exists(data(j)) Then
-                        FilePath = "/folder"
-                    ElseIf Len(FilePath) > 1 Then
-                        FilePath = FilePath.Substring(1, Len(FilePath) - 1) '最初の文字列の除去
+                        Extention = "/folder"
+                    ElseIf Len(Extention) > 1 Then
+                        Extention = Extention.Substring(1, Len(Extention) - 1) '最初の文字列の除去
                     Else
-                        FilePath = "/none"
+                        Extention = "/none"
                     End If
 
                     Me.lvFileList.Items.Add("実行待ち") '項目追加
@@ -1731,7 +1731,7 @@ Public Class frmMain
                         If Setting.lvExtSetting.Items(k).Text = "/default" Then
                             index = k
                         End If
-                        If (FilePath = Setting.lvExtSetting.Items(k).Text) Then
+                        If (Extention = Setting.lvExtSetting.Items(k).Text) Then
                             Me.lvFileList.Items(Me.lvFileList.Items.Count - 1).SubItems.Add(Setting.lvExtSetting.Items(k).SubItems(1).Text)
                             Target(0) = Setting.lvExtSetting.Items(k).SubItems(2).Text
                             Target(1) = data(j)
