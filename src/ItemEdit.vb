@@ -32,14 +32,11 @@ Public Class ItemEdit
     End Sub
 
     Private Sub ItemEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim SelectedIndex As String
         Dim AppPath As String
         Dim CmdProcess As String
         Dim Command As String
         Dim Path As String
         Dim CompleteCondition As String
-
-        SelectedIndex = frmMain.lvFileList.SelectedItems(0).Index.ToString()
 
         ' Kept in a public field so OK can fall back to it. A row must be selected, and sub-item
         ' indexes 1 to 5 here must match those written on OK.

@@ -224,7 +224,7 @@ Public Class frmMain
                     If Not (CBool(Me.Invoke(GCF))) Then
                         ' CpuTime1 is rebuilt every second from the main process total, and the
                         ' children's totals are added below.
-                        CpuTime1 = CType(p.TotalProcessorTime.TotalMilliseconds, Double)
+                        CpuTime1 = p.TotalProcessorTime.TotalMilliseconds
                         ' Each "Process" counter instance is checked for a creating process ID
                         ' equal to p.Id, so only direct children of the job are counted, not their
                         ' own children. A child is recorded in pids/CpuTimes the first second it
@@ -236,18 +236,17 @@ Public Class frmMain
                             If Test_Process(pid, p.Id) = 1 Then
                                 Dim TargetID As Integer = PID_c.RawValue
                                 Dim flag As Integer = 0
-                                Dim p2 As Process = New Process
-                                p2 = Process.GetProcessById(TargetID)
+                                Dim p2 As Process = Process.GetProcessById(TargetID)
                                 For i As Integer = 0 To (pids.Count - 1)
                                     If Test_PID(pid, pids(i)) = 1 Then
-                                        CpuTimes(i) = CType(p2.TotalProcessorTime.TotalMilliseconds, Double)
+                                        CpuTimes(i) = p2.TotalProcessorTime.TotalMilliseconds
                                         CpuTime1 = CpuTime1 + CpuTimes(i)
                                         flag = flag + 1
                                     End If
                                 Next
                                 If flag = 0 Then
                                     pids.Add(TargetID)
-                                    CpuTimes.Add(CType(p2.TotalProcessorTime.TotalMilliseconds, Double))
+                                    CpuTimes.Add(p2.TotalProcessorTime.TotalMilliseconds)
                                 Else
                                     flag = 0
                                 End If
@@ -368,7 +367,7 @@ Public Class frmMain
         Dim RP As New SetReturnValueDelegate(AddressOf SetReturnValue)
         Dim PP As New SetPathDelegate(AddressOf SetPath)
         Dim AP As New SetAppPathDelegate(AddressOf SetAppPath)
-        Dim GP As New SetConditionDelegate(AddressOf GetPath)
+        Dim GP As New GetPathDelegate(AddressOf GetPath)
         Dim GC As New GetCommandDelegate(AddressOf GetCommand)
         Dim GT As New GetToCMDDelegate(AddressOf GetToCMD)
         Dim GCF As New GetCancelFlagDelegate(AddressOf GetCancelFlag)
@@ -749,7 +748,6 @@ Public Class frmMain
                             ' and no sound.
                             ComConfig = SHERB_NOCONFIRMATION Or SHERB_NOPROGRESSUI Or SHERB_NOSOUND
                             ComResult = ""
-                            ComResult = ""
 
                             ReturnValue = SHEmptyRecycleBin(GetDesktopWindow(), ComResult, ComConfig)
 
@@ -823,42 +821,33 @@ Public Class frmMain
         Me.lvFileList.Items(Me.Executing_number).SubItems(4).Text = apppath
     End Sub
     Private Function GetPath() As String
-        Dim path As String = lvFileList.Items(Executing_number).SubItems(3).Text
-        Return path
+        Return lvFileList.Items(Executing_number).SubItems(3).Text
     End Function
     Private Function GetCommand() As String
-        Dim path As String = lvFileList.Items(Executing_number).SubItems(2).Text
-        Return path
+        Return lvFileList.Items(Executing_number).SubItems(2).Text
     End Function
     Private Function GetAppPath() As String
-        Dim path As String = lvFileList.Items(Executing_number).SubItems(4).Text
-        Return path
+        Return lvFileList.Items(Executing_number).SubItems(4).Text
     End Function
 
     Private Function GetToCMD() As String
-        Dim path As String = lvFileList.Items(Executing_number).SubItems(5).Text
-        Return path
+        Return lvFileList.Items(Executing_number).SubItems(5).Text
     End Function
     Private Function GetCancelFlag() As Boolean
-        Dim flag As Boolean = CType(Me.CancelFlag, Boolean)
-        Return flag
+        Return Me.CancelFlag
     End Function
     Private Function GetCondition(ByVal num As Integer) As String
-        Dim cond As String = Me.lvFileList.Items(num).Text
-        Return cond
+        Return Me.lvFileList.Items(num).Text
     End Function
 
     Private Function GetCancelNumber() As Integer
-        Dim iCancelNum As Integer = CType(Me.CancelNumber, Integer)
-        Return iCancelNum
+        Return Me.CancelNumber
     End Function
     Private Function GetPriority() As Boolean
-        Dim flag As Boolean = CType(cmnuiPriority.Checked, Boolean)
-        Return flag
+        Return cmnuiPriority.Checked
     End Function
     Private Function GetTwenty() As Boolean
-        Dim flag As Boolean = CType(cmnuiWait.Checked, Boolean)
-        Return flag
+        Return cmnuiWait.Checked
     End Function
 #End Region
 
@@ -1163,7 +1152,6 @@ Public Class frmMain
     ''' </summary>
     Public Sub AddAllSetting(ByVal AllStr As String)
         Dim Pos As Integer = 0
-        Pos = 0
         Dim SetText As String
         Setting.lvAllSetting.Sorting = SortOrder.None
         Pos = AllStr.IndexOf("||")
@@ -1187,7 +1175,6 @@ Public Class frmMain
     ''' </summary>
     Public Sub AddList(ByVal AllStr As String)
         Dim Pos As Integer = 0
-        Pos = 0
         Dim SetText As String
         Pos = AllStr.IndexOf("||")
         SetText = AllStr.Substring(0, Pos)
