@@ -5,9 +5,8 @@ Imports System.Media
 
 Public Class frmMain
     ''' <summary>
-    ''' The idle title is exactly this string, 14 characters long. The drop and paste handlers test
-    ''' Len(Me.Text) &lt;&gt; 14 to tell whether a run is in progress, so changing its length
-    ''' changes that test.
+    ''' The idle title is exactly this string. The drop and paste handlers take a title of any other
+    ''' length to mean that a run is in progress.
     ''' </summary>
     Public VersionNumber As String = "ExecS 0.2.3.03"
     ''' <summary>
@@ -741,9 +740,6 @@ Public Class frmMain
                     If lvFileList.Items(i).Text = "完了" Then
                         lvFileList.Items(i).BackColor = Color.PaleGreen
                         If cmnuiTrash.Checked() Then
-                            Const SHERB_NOCONFIRMATION As Integer = &H1  ' //ゴミ箱を空にする時に確認ダイアログを表示しない
-                            Const SHERB_NOPROGRESSUI As Integer = &H2  ' //進捗ダイアログを表示しない
-                            Const SHERB_NOSOUND As Integer = &H4  ' //終了時に音を鳴らさない
                             ' The three flags combine to 7: no confirmation, no progress dialog
                             ' and no sound.
                             ComConfig = SHERB_NOCONFIRMATION Or SHERB_NOPROGRESSUI Or SHERB_NOSOUND
@@ -972,7 +968,7 @@ Public Class frmMain
 
         Me.lvFileList.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
         Me.lvFileList.EnsureVisible(Me.lvFileList.Items.Count - 1)
-        If Len(Me.Text) <> 14 Then
+        If Len(Me.Text) <> Len(VersionNumber) Then
             Me.Text = (Me.Executing_number + 1).ToString & "/" & Me.lvFileList.Items.Count.ToString & "処理中..." & VersionNumber
         End If
 
@@ -1766,7 +1762,7 @@ Public Class frmMain
 
                 Me.lvFileList.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
                 Me.lvFileList.EnsureVisible(Me.lvFileList.Items.Count - 1)
-                If Len(Me.Text) <> 14 Then
+                If Len(Me.Text) <> Len(VersionNumber) Then
                     Me.Text = (Me.Executing_number + 1).ToString & "/" & Me.lvFileList.Items.Count.ToString & "処理中..." & VersionNumber
                 End If
 
