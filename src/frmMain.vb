@@ -488,7 +488,7 @@ Public Class frmMain
     End Sub
 #End Region
 
-#Region "終わり方6の時の完了状態"
+#Region "強制終了完了状態"
     ''' <summary>
     ''' exeファイルをその場で完了状態に
     ''' </summary>
@@ -1105,7 +1105,7 @@ Public Class frmMain
 
 #End Region
 
-#Region "カンリョウジョウタイ"
+#Region "フォームの読み込み・終了"
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Setting the flag lets a running wait loop stop while the form closes.
         CancelFlag = True
@@ -1621,7 +1621,7 @@ Public Class frmMain
     End Sub
 #End Region
 
-#Region "kudan"
+#Region "cmnuKill"
     Private Sub cmnuKill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuKill.Click
         If Me.ReturnValueP IsNot Nothing AndAlso Not Me.ReturnValueP.HasExited Then Me.ReturnValueP.Kill()
     End Sub
